@@ -10,4 +10,13 @@ Partial Public Class TheRhinOffsets_MakeOffsetTableCommand
     Public Overrides Function EnglishCommandName() as String
        return "RhinOffsets_MakeOffsetTable"
     End Function
+
+    ' The encrypted script is not part of these sources.
+    Private ReadOnly ScriptBlock() As Integer = {}
+
+    Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandContext) As RMA.Rhino.IRhinoCommand.result
+        LoadLibraries()
+        RMA.Rhino.RhUtil.RhinoApp.RunScript("-_RunScript (" & MonkeyDecryption(ScriptBlock) & ")")
+        Return RMA.Rhino.IRhinoCommand.result.success
+    End Function
 End Class
