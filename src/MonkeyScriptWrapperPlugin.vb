@@ -16,9 +16,7 @@ Public Class MonkeyScriptWrapperPlugin
     ''' </summary>
     Overrides Function PlugInID() As Guid
 
-        Dim myGuid As New System.Guid("{5324194a-2748-4a11-60d5-480c1593b741}")
-
-        Return myGuid
+        Return New System.Guid("{5324194a-2748-4a11-60d5-480c1593b741}")
     End Function
 
     Overrides Function PlugInName() As String

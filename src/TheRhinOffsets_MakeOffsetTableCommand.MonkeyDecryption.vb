@@ -6,9 +6,8 @@ Partial Public Class TheRhinOffsets_MakeOffsetTableCommand
     Dim Multipliers() As Integer = {0, 0, 0, 0, 0, 0, 0, 0, 0}
     For i As Integer = 0 To Block.Length - 1
       ' The key repeats every nine entries, so entry 9 reuses key entry 0.
-      Dim TmpInt As Integer = Block(i) Xor Multipliers(i Mod 9)
       ' ConvertFromUtf32 throws for surrogate or out-of-range code points.
-      ReturnValue(i) = CChar(Char.ConvertFromUtf32(TmpInt))
+      ReturnValue(i) = CChar(Char.ConvertFromUtf32(Block(i) Xor Multipliers(i Mod 9)))
     Next
     Return New String(ReturnValue)
   End Function
