@@ -62,13 +62,11 @@ Public Class MonkeyScriptWrapperPlugin
         ' Without a sender there is no item text to dispatch on.
         If sender Is Nothing Then Exit Sub
 
-        Dim M As MRhinoMenuItem = sender
-
-        Dim ItemName As String = M.Text
+        Dim MenuItem As MRhinoMenuItem = sender
 
         ' Upper-casing makes matching case-insensitive. Renaming an item without its Case sends it
         ' to Case Else.
-        Select Case ItemName.ToUpper
+        Select Case MenuItem.Text.ToUpper
 
             ' Empty item text runs nothing and prints nothing.
             Case ""
